@@ -853,3 +853,433 @@ Public Class DocumentResponseStatusInfo
         RaiseEvent PropertyChanged(Me, New PropertyChangedEventArgs(propertyName))
     End Sub
 End Class
+
+''' <summary>
+''' The state of an invoice, in InvoiceStatusInfo and InvoiceStatusWithLogInfo.
+''' </summary>
+<Serializable()>
+<GeneratedCodeAttribute("System.Xml", "4.0.30319.18060")>
+<[XmlType](Namespace:="http://tempuri.org/")>
+Public Enum InvoiceStatus
+    Draft
+    Canceled
+    Sent
+    Approved
+    Declined
+End Enum
+
+''' <summary>
+''' The answer given to a received invoice in DocumentResponseInfo.
+''' </summary>
+<Serializable()>
+<GeneratedCodeAttribute("System.Xml", "4.0.30319.18060")>
+<[XmlType](Namespace:="http://tempuri.org/")>
+Public Enum DocumentResponseStatus
+    Accepted
+    Declined
+    Taken
+End Enum
+
+''' <summary>
+''' The state of an answer sent with SendDocumentResponse, in DocumentResponseStatusInfo.
+''' </summary>
+<Serializable()>
+<GeneratedCodeAttribute("System.Xml", "4.0.30319.18060")>
+<[XmlType](Namespace:="http://tempuri.org/")>
+Public Enum DocumentResponseEntityStatus
+    None
+    Succeeded
+    Failed
+End Enum
+
+''' <summary>
+''' Which views an XSLT uploaded with SetXsltView renders.
+''' </summary>
+<Serializable()>
+<GeneratedCodeAttribute("System.Xml", "4.0.30319.18060")>
+<[XmlType](Namespace:="http://tempuri.org/")>
+Public Enum XsltViewType
+    Invoice
+    DocumentResponse
+End Enum
+
+''' <summary>
+''' The UBL invoice, with only the values this library reads: its number, UUID and issue date.
+''' </summary>
+<Serializable()>
+<DebuggerStepThrough()>
+<GeneratedCodeAttribute("System.Xml", "4.0.30319.18060")>
+<DesignerCategory("code")>
+<[XmlType](Namespace:="urn:oasis:names:specification:ubl:schema:xsd:Invoice-2")>
+Public Class InvoiceType
+    Implements System.ComponentModel.INotifyPropertyChanged
+
+    Private idField As String
+
+    Private uuidField As String
+
+    Private issueDateField As Date
+
+    <XmlElement(Namespace:="urn:oasis:names:specification:ubl:schema:xsd:CommonBasicComponents-2", Order:=0)>
+    Public Property ID() As String
+        Get
+            Return Me.idField
+        End Get
+        Set(ByVal value As String)
+            Me.idField = value
+            Me.RaisePropertyChanged("ID")
+        End Set
+    End Property
+
+    <XmlElement(Namespace:="urn:oasis:names:specification:ubl:schema:xsd:CommonBasicComponents-2", Order:=1)>
+    Public Property UUID() As String
+        Get
+            Return Me.uuidField
+        End Get
+        Set(ByVal value As String)
+            Me.uuidField = value
+            Me.RaisePropertyChanged("UUID")
+        End Set
+    End Property
+
+    <XmlElement(Namespace:="urn:oasis:names:specification:ubl:schema:xsd:CommonBasicComponents-2", DataType:="date", Order:=2)>
+    Public Property IssueDate() As Date
+        Get
+            Return Me.issueDateField
+        End Get
+        Set(ByVal value As Date)
+            Me.issueDateField = value
+            Me.RaisePropertyChanged("IssueDate")
+        End Set
+    End Property
+
+    Public Event PropertyChanged As PropertyChangedEventHandler Implements INotifyPropertyChanged.PropertyChanged
+
+    Protected Sub RaisePropertyChanged(ByVal propertyName As String)
+        RaiseEvent PropertyChanged(Me, New PropertyChangedEventArgs(propertyName))
+    End Sub
+End Class
+
+''' <summary>
+''' An invoice with the caller's own id for it.
+''' </summary>
+<Serializable()>
+<DebuggerStepThrough()>
+<GeneratedCodeAttribute("System.Xml", "4.0.30319.18060")>
+<DesignerCategory("code")>
+<[XmlType](Namespace:="http://tempuri.org/")>
+Public Class InvoiceInfo
+    Implements System.ComponentModel.INotifyPropertyChanged
+
+    Private invoiceField As InvoiceType
+
+    Private localDocumentIdField As String
+
+    <XmlElement(Order:=0)>
+    Public Property Invoice() As InvoiceType
+        Get
+            Return Me.invoiceField
+        End Get
+        Set(ByVal value As InvoiceType)
+            Me.invoiceField = value
+            Me.RaisePropertyChanged("Invoice")
+        End Set
+    End Property
+
+    <XmlElement(Order:=1)>
+    Public Property LocalDocumentId() As String
+        Get
+            Return Me.localDocumentIdField
+        End Get
+        Set(ByVal value As String)
+            Me.localDocumentIdField = value
+            Me.RaisePropertyChanged("LocalDocumentId")
+        End Set
+    End Property
+
+    Public Event PropertyChanged As PropertyChangedEventHandler Implements INotifyPropertyChanged.PropertyChanged
+
+    Protected Sub RaisePropertyChanged(ByVal propertyName As String)
+        RaiseEvent PropertyChanged(Me, New PropertyChangedEventArgs(propertyName))
+    End Sub
+End Class
+
+''' <summary>
+''' Status of one invoice, laid out as InvoiceStatusWithLogInfo without its Logs.
+''' </summary>
+<Serializable()>
+<DebuggerStepThrough()>
+<GeneratedCodeAttribute("System.Xml", "4.0.30319.18060")>
+<DesignerCategory("code")>
+<[XmlType](Namespace:="http://tempuri.org/")>
+Public Class InvoiceStatusInfo
+    Implements System.ComponentModel.INotifyPropertyChanged
+
+    Private localDocumentIdField As String
+
+    Private statusField As InvoiceStatus
+
+    Private statusCodeField As Integer
+
+    Private invoiceIdField As String
+
+    Private messageField As String
+
+    Private envelopeStatusCodeField As Integer
+
+    <XmlElement(Order:=0)>
+    Public Property LocalDocumentId() As String
+        Get
+            Return Me.localDocumentIdField
+        End Get
+        Set(ByVal value As String)
+            Me.localDocumentIdField = value
+            Me.RaisePropertyChanged("LocalDocumentId")
+        End Set
+    End Property
+
+    <XmlAttribute()>
+    Public Property Status() As InvoiceStatus
+        Get
+            Return Me.statusField
+        End Get
+        Set(ByVal value As InvoiceStatus)
+            Me.statusField = value
+            Me.RaisePropertyChanged("Status")
+        End Set
+    End Property
+
+    <XmlAttribute()>
+    Public Property StatusCode() As Integer
+        Get
+            Return Me.statusCodeField
+        End Get
+        Set(ByVal value As Integer)
+            Me.statusCodeField = value
+            Me.RaisePropertyChanged("StatusCode")
+        End Set
+    End Property
+
+    <XmlAttribute()>
+    Public Property InvoiceId() As String
+        Get
+            Return Me.invoiceIdField
+        End Get
+        Set(ByVal value As String)
+            Me.invoiceIdField = value
+            Me.RaisePropertyChanged("InvoiceId")
+        End Set
+    End Property
+
+    <XmlAttribute()>
+    Public Property Message() As String
+        Get
+            Return Me.messageField
+        End Get
+        Set(ByVal value As String)
+            Me.messageField = value
+            Me.RaisePropertyChanged("Message")
+        End Set
+    End Property
+
+    <XmlAttribute()>
+    Public Property EnvelopeStatusCode() As Integer
+        Get
+            Return Me.envelopeStatusCodeField
+        End Get
+        Set(ByVal value As Integer)
+            Me.envelopeStatusCodeField = value
+            Me.RaisePropertyChanged("EnvelopeStatusCode")
+        End Set
+    End Property
+
+    Public Event PropertyChanged As PropertyChangedEventHandler Implements INotifyPropertyChanged.PropertyChanged
+
+    Protected Sub RaisePropertyChanged(ByVal propertyName As String)
+        RaiseEvent PropertyChanged(Me, New PropertyChangedEventArgs(propertyName))
+    End Sub
+End Class
+
+''' <summary>
+''' A registered e-invoice user: tax ID and alias.
+''' </summary>
+<Serializable()>
+<DebuggerStepThrough()>
+<GeneratedCodeAttribute("System.Xml", "4.0.30319.18060")>
+<DesignerCategory("code")>
+<[XmlType](Namespace:="http://tempuri.org/")>
+Public Class SystemUser
+    Implements System.ComponentModel.INotifyPropertyChanged
+
+    Private vknTcknField As String
+
+    Private aliasField As String
+
+    <XmlAttribute()>
+    Public Property VknTckn() As String
+        Get
+            Return Me.vknTcknField
+        End Get
+        Set(ByVal value As String)
+            Me.vknTcknField = value
+            Me.RaisePropertyChanged("VknTckn")
+        End Set
+    End Property
+
+    <XmlAttribute()>
+    Public Property [Alias]() As String
+        Get
+            Return Me.aliasField
+        End Get
+        Set(ByVal value As String)
+            Me.aliasField = value
+            Me.RaisePropertyChanged("Alias")
+        End Set
+    End Property
+
+    Public Event PropertyChanged As PropertyChangedEventHandler Implements INotifyPropertyChanged.PropertyChanged
+
+    Protected Sub RaisePropertyChanged(ByVal propertyName As String)
+        RaiseEvent PropertyChanged(Me, New PropertyChangedEventArgs(propertyName))
+    End Sub
+End Class
+
+''' <summary>
+''' One page of InvoiceInfo items, as the paged queries return it.
+''' </summary>
+<Serializable()>
+<DebuggerStepThrough()>
+<GeneratedCodeAttribute("System.Xml", "4.0.30319.18060")>
+<DesignerCategory("code")>
+<[XmlType](Namespace:="http://tempuri.org/")>
+Public Class PagedResponseOfInvoiceInfo
+    Implements System.ComponentModel.INotifyPropertyChanged
+
+    Private itemsField As InvoiceInfo()
+
+    Private pageIndexField As Integer
+
+    Private totalCountField As Integer
+
+    Private totalPagesField As Integer
+
+    <XmlElementAttribute("Items", Order:=0)>
+    Public Property Items() As InvoiceInfo()
+        Get
+            Return Me.itemsField
+        End Get
+        Set(ByVal value As InvoiceInfo())
+            Me.itemsField = value
+            Me.RaisePropertyChanged("Items")
+        End Set
+    End Property
+
+    <XmlAttribute()>
+    Public Property PageIndex() As Integer
+        Get
+            Return Me.pageIndexField
+        End Get
+        Set(ByVal value As Integer)
+            Me.pageIndexField = value
+            Me.RaisePropertyChanged("PageIndex")
+        End Set
+    End Property
+
+    <XmlAttribute()>
+    Public Property TotalCount() As Integer
+        Get
+            Return Me.totalCountField
+        End Get
+        Set(ByVal value As Integer)
+            Me.totalCountField = value
+            Me.RaisePropertyChanged("TotalCount")
+        End Set
+    End Property
+
+    <XmlAttribute()>
+    Public Property TotalPages() As Integer
+        Get
+            Return Me.totalPagesField
+        End Get
+        Set(ByVal value As Integer)
+            Me.totalPagesField = value
+            Me.RaisePropertyChanged("TotalPages")
+        End Set
+    End Property
+
+    Public Event PropertyChanged As PropertyChangedEventHandler Implements INotifyPropertyChanged.PropertyChanged
+
+    Protected Sub RaisePropertyChanged(ByVal propertyName As String)
+        RaiseEvent PropertyChanged(Me, New PropertyChangedEventArgs(propertyName))
+    End Sub
+End Class
+
+''' <summary>
+''' One page of SystemUser items, as the paged queries return it.
+''' </summary>
+<Serializable()>
+<DebuggerStepThrough()>
+<GeneratedCodeAttribute("System.Xml", "4.0.30319.18060")>
+<DesignerCategory("code")>
+<[XmlType](Namespace:="http://tempuri.org/")>
+Public Class PagedResponseOfSystemUser
+    Implements System.ComponentModel.INotifyPropertyChanged
+
+    Private itemsField As SystemUser()
+
+    Private pageIndexField As Integer
+
+    Private totalCountField As Integer
+
+    Private totalPagesField As Integer
+
+    <XmlElementAttribute("Items", Order:=0)>
+    Public Property Items() As SystemUser()
+        Get
+            Return Me.itemsField
+        End Get
+        Set(ByVal value As SystemUser())
+            Me.itemsField = value
+            Me.RaisePropertyChanged("Items")
+        End Set
+    End Property
+
+    <XmlAttribute()>
+    Public Property PageIndex() As Integer
+        Get
+            Return Me.pageIndexField
+        End Get
+        Set(ByVal value As Integer)
+            Me.pageIndexField = value
+            Me.RaisePropertyChanged("PageIndex")
+        End Set
+    End Property
+
+    <XmlAttribute()>
+    Public Property TotalCount() As Integer
+        Get
+            Return Me.totalCountField
+        End Get
+        Set(ByVal value As Integer)
+            Me.totalCountField = value
+            Me.RaisePropertyChanged("TotalCount")
+        End Set
+    End Property
+
+    <XmlAttribute()>
+    Public Property TotalPages() As Integer
+        Get
+            Return Me.totalPagesField
+        End Get
+        Set(ByVal value As Integer)
+            Me.totalPagesField = value
+            Me.RaisePropertyChanged("TotalPages")
+        End Set
+    End Property
+
+    Public Event PropertyChanged As PropertyChangedEventHandler Implements INotifyPropertyChanged.PropertyChanged
+
+    Protected Sub RaisePropertyChanged(ByVal propertyName As String)
+        RaiseEvent PropertyChanged(Me, New PropertyChangedEventArgs(propertyName))
+    End Sub
+End Class

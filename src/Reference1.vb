@@ -184,6 +184,155 @@ Public Class SystemUsersResponse
     End Property
 End Class
 
+''' <summary>
+''' The HTML view of an invoice or of its answer, in one &lt;Value&gt; element.
+''' </summary>
+<System.CodeDom.Compiler.GeneratedCodeAttribute("System.Xml", "4.0.30319.18060"),  _
+ System.SerializableAttribute(),  _
+ System.Diagnostics.DebuggerStepThroughAttribute(),  _
+ System.ComponentModel.DesignerCategoryAttribute("code"),  _
+ System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+Public Class InvoiceViewResponse
+    Inherits Response
+    
+    Private valueField As ViewResult
+    
+    '''<remarks/>
+    <System.Xml.Serialization.XmlElementAttribute(Order:=0)>  _
+    Public Property Value() As ViewResult
+        Get
+            Return Me.valueField
+        End Get
+        Set
+            Me.valueField = value
+            Me.RaisePropertyChanged("Value")
+        End Set
+    End Property
+End Class
+
+''' <summary>
+''' Uses the same flat &lt;Value&gt; array layout and Order rule as InvoiceIdentitiesResponse.
+''' </summary>
+<System.CodeDom.Compiler.GeneratedCodeAttribute("System.Xml", "4.0.30319.18060"),  _
+ System.SerializableAttribute(),  _
+ System.Diagnostics.DebuggerStepThroughAttribute(),  _
+ System.ComponentModel.DesignerCategoryAttribute("code"),  _
+ System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+Public Class InvoiceStatusWithLogResponse
+    Inherits Response
+    
+    Private valueField As InvoiceStatusWithLogInfo()
+    
+    '''<remarks/>
+    <System.Xml.Serialization.XmlElementAttribute("Value", Order:=0)>  _
+    Public Property Value() As InvoiceStatusWithLogInfo()
+        Get
+            Return Me.valueField
+        End Get
+        Set
+            Me.valueField = value
+            Me.RaisePropertyChanged("Value")
+        End Set
+    End Property
+End Class
+
+''' <summary>
+''' The service contract. Every message is an XmlSerializer type, so every operation uses the
+''' XmlSerializer format.
+''' </summary>
+<System.CodeDom.Compiler.GeneratedCodeAttribute("System.ServiceModel", "4.0.0.0"),  _
+ System.ServiceModel.ServiceContractAttribute([Namespace]:="http://tempuri.org/")>  _
+Public Interface IIntegration
+    
+    <System.ServiceModel.OperationContractAttribute(),  _
+     System.ServiceModel.XmlSerializerFormatAttribute(SupportFaults:=True)>  _
+    Function IsEInvoiceUser(ByVal vknTckn As String, ByVal [alias] As String) As FlagResponse
+    
+    <System.ServiceModel.OperationContractAttribute(),  _
+     System.ServiceModel.XmlSerializerFormatAttribute(SupportFaults:=True)>  _
+    Function GetEInvoiceUsers(ByVal pagination As PagedQueryContext) As SystemUsersResponse
+    
+    <System.ServiceModel.OperationContractAttribute(),  _
+     System.ServiceModel.XmlSerializerFormatAttribute(SupportFaults:=True)>  _
+    Function SetXsltView(ByVal type As XsltViewType, ByVal fileContent As String) As FlagResponse
+    
+    <System.ServiceModel.OperationContractAttribute(),  _
+     System.ServiceModel.XmlSerializerFormatAttribute(SupportFaults:=True)>  _
+    Function ValidateInvoice(ByVal invoice As InvoiceType) As FlagResponse
+    
+    <System.ServiceModel.OperationContractAttribute(),  _
+     System.ServiceModel.XmlSerializerFormatAttribute(SupportFaults:=True)>  _
+    Function GetInboxInvoices(ByVal query As InboxInvoiceQueryModel) As InvoicesResponse
+    
+    <System.ServiceModel.OperationContractAttribute(),  _
+     System.ServiceModel.XmlSerializerFormatAttribute(SupportFaults:=True)>  _
+    Function GetInboxInvoice(ByVal invoiceId As String) As InvoiceResponse
+    
+    <System.ServiceModel.OperationContractAttribute(),  _
+     System.ServiceModel.XmlSerializerFormatAttribute(SupportFaults:=True)>  _
+    Function QueryInboxInvoiceStatus(ByVal invoiceIds() As String) As InvoiceStatusResponse
+    
+    <System.ServiceModel.OperationContractAttribute(),  _
+     System.ServiceModel.XmlSerializerFormatAttribute(SupportFaults:=True)>  _
+    Function SetInvoicesTaken(ByVal invoices() As String) As FlagResponse
+    
+    <System.ServiceModel.OperationContractAttribute(),  _
+     System.ServiceModel.XmlSerializerFormatAttribute(SupportFaults:=True)>  _
+    Function SendDocumentResponse(ByVal responses() As DocumentResponseInfo) As FlagResponse
+    
+    <System.ServiceModel.OperationContractAttribute(),  _
+     System.ServiceModel.XmlSerializerFormatAttribute(SupportFaults:=True)>  _
+    Function QueryDocumentResponseStatus(ByVal invoiceIds() As String) As DocumentResponseStatusResponse
+    
+    <System.ServiceModel.OperationContractAttribute(),  _
+     System.ServiceModel.XmlSerializerFormatAttribute(SupportFaults:=True)>  _
+    Function GetOutboxInvoices(ByVal query As InvoiceQueryModel) As InvoicesResponse
+    
+    <System.ServiceModel.OperationContractAttribute(),  _
+     System.ServiceModel.XmlSerializerFormatAttribute(SupportFaults:=True)>  _
+    Function GetOutboxInvoice(ByVal invoiceId As String) As InvoiceResponse
+    
+    <System.ServiceModel.OperationContractAttribute(),  _
+     System.ServiceModel.XmlSerializerFormatAttribute(SupportFaults:=True)>  _
+    Function QueryOutboxInvoiceStatus(ByVal invoiceIds() As String) As InvoiceStatusResponse
+    
+    <System.ServiceModel.OperationContractAttribute(),  _
+     System.ServiceModel.XmlSerializerFormatAttribute(SupportFaults:=True)>  _
+    Function SaveAsDraft(ByVal invoices() As InvoiceInfo) As InvoiceIdentitiesResponse
+    
+    <System.ServiceModel.OperationContractAttribute(),  _
+     System.ServiceModel.XmlSerializerFormatAttribute(SupportFaults:=True)>  _
+    Function SendInvoice(ByVal invoices() As InvoiceInfo) As InvoiceIdentitiesResponse
+    
+    <System.ServiceModel.OperationContractAttribute(),  _
+     System.ServiceModel.XmlSerializerFormatAttribute(SupportFaults:=True)>  _
+    Function SendDraft(ByVal invoiceIds() As String) As FlagResponse
+    
+    <System.ServiceModel.OperationContractAttribute(),  _
+     System.ServiceModel.XmlSerializerFormatAttribute(SupportFaults:=True)>  _
+    Function CancelDraft(ByVal invoiceIds() As String) As FlagResponse
+    
+    <System.ServiceModel.OperationContractAttribute(),  _
+     System.ServiceModel.XmlSerializerFormatAttribute(SupportFaults:=True)>  _
+    Function GetInboxInvoiceView(ByVal invoiceId As String) As InvoiceViewResponse
+    
+    <System.ServiceModel.OperationContractAttribute(),  _
+     System.ServiceModel.XmlSerializerFormatAttribute(SupportFaults:=True)>  _
+    Function GetOutboxInvoiceView(ByVal invoiceId As String) As InvoiceViewResponse
+    
+    <System.ServiceModel.OperationContractAttribute(),  _
+     System.ServiceModel.XmlSerializerFormatAttribute(SupportFaults:=True)>  _
+    Function GetOutboxInvoiceResponseView(ByVal invoiceId As String) As InvoiceViewResponse
+    
+    <System.ServiceModel.OperationContractAttribute(),  _
+     System.ServiceModel.XmlSerializerFormatAttribute(SupportFaults:=True)>  _
+    Function GetInboxInvoiceStatusWithLogs(ByVal invoiceIds() As String) As InvoiceStatusWithLogResponse
+    
+    <System.ServiceModel.OperationContractAttribute(),  _
+     System.ServiceModel.XmlSerializerFormatAttribute(SupportFaults:=True)>  _
+    Function GetOutboxInvoiceStatusWithLogs(ByVal invoiceIds() As String) As InvoiceStatusWithLogResponse
+End Interface
+
 '''<remarks/>
 <System.CodeDom.Compiler.GeneratedCodeAttribute("System.ServiceModel", "4.0.0.0"),  _
  System.Diagnostics.DebuggerStepThroughAttribute()>  _
