@@ -228,31 +228,20 @@ Public Class IntegrationService
         Return One(invoiceId, True)
     End Function
 
-    ''' <summary>
-    ''' The statuses of the ids in the box, with their logs when withLogs is set. Refused
-    ''' (Nothing, with the reason) when an id is unknown.
-    ''' </summary>
-    Private Function Statuses(ids As String(), inbox As Boolean, withLogs As Boolean, ByRef reason As String) As InvoiceStatusWithLogInfo()
-        Dim found As New List(Of Stored)
-        reason = Find(ids, inbox, found)
-        If reason IsNot Nothing Then Return Nothing
-        Return found.Select(Function(s) New InvoiceStatusWithLogInfo With {.Status = s.Status, .StatusCode = s.Status, .InvoiceId = s.Id,
-            .LocalDocumentId = s.Info.LocalDocumentId, .Logs = If(withLogs, s.Logs.ToArray(), Nothing)}).ToArray()
-    End Function
-
     Private Function QueryStatus(ids As String(), inbox As Boolean) As InvoiceStatusResponse
-        Dim reason As String = Nothing
-        Dim infos = Statuses(ids, inbox, False, reason)
+        Dim found As New List(Of Stored)
+        Dim reason = Find(ids, inbox, found)
         If reason IsNot Nothing Then Return Refused(Of InvoiceStatusResponse)(reason)
-        Return New InvoiceStatusResponse With {.IsSucceded = True, .Value = infos.Select(Function(i) New InvoiceStatusInfo With {
-            .Status = i.Status, .StatusCode = i.StatusCode, .InvoiceId = i.InvoiceId, .LocalDocumentId = i.LocalDocumentId}).ToArray()}
+        Return New InvoiceStatusResponse With {.IsSucceded = True, .Value = found.Select(Function(s) New InvoiceStatusInfo With {
+            .Status = s.Status, .StatusCode = s.Status, .InvoiceId = s.Id, .LocalDocumentId = s.Info.LocalDocumentId}).ToArray()}
     End Function
 
     Private Function StatusWithLogs(ids As String(), inbox As Boolean) As InvoiceStatusWithLogResponse
-        Dim reason As String = Nothing
-        Dim infos = Statuses(ids, inbox, True, reason)
+        Dim found As New List(Of Stored)
+        Dim reason = Find(ids, inbox, found)
         If reason IsNot Nothing Then Return Refused(Of InvoiceStatusWithLogResponse)(reason)
-        Return New InvoiceStatusWithLogResponse With {.IsSucceded = True, .Value = infos}
+        Return New InvoiceStatusWithLogResponse With {.IsSucceded = True, .Value = found.Select(Function(s) New InvoiceStatusWithLogInfo With {
+            .Status = s.Status, .StatusCode = s.Status, .InvoiceId = s.Id, .LocalDocumentId = s.Info.LocalDocumentId, .Logs = s.Logs.ToArray()}).ToArray()}
     End Function
 
     Public Function QueryOutboxInvoiceStatus(invoiceIds As String()) As InvoiceStatusResponse Implements IIntegration.QueryOutboxInvoiceStatus
@@ -289,15 +278,14 @@ Public Class IntegrationService
             Dim reason = Find({answer.InvoiceId}, True, found)
             Dim s = found.FirstOrDefault()
             If reason Is Nothing AndAlso s.Status <> InvoiceStatus.Sent Then reason = "Invoice '" & s.Id & "' is already answered."
+            Dim state = If(reason Is Nothing, DocumentResponseEntityStatus.Succeeded, DocumentResponseEntityStatus.Failed)
+            If s IsNot Nothing Then s.AnswerState = New DocumentResponseStatusInfo With {.Status = state, .StatusCode = state,
+                .InvoiceId = s.Id, .Message = If(reason, answer.ResponseStatus.ToString())}
             If reason IsNot Nothing Then
                 allSucceeded = False
-                If s IsNot Nothing Then s.AnswerState = New DocumentResponseStatusInfo With {.Status = DocumentResponseEntityStatus.Failed,
-                    .StatusCode = DocumentResponseEntityStatus.Failed, .InvoiceId = s.Id, .Message = reason}
                 Continue For
             End If
             s.Answer = answer
-            s.AnswerState = New DocumentResponseStatusInfo With {.Status = DocumentResponseEntityStatus.Succeeded,
-                .StatusCode = DocumentResponseEntityStatus.Succeeded, .InvoiceId = s.Id, .Message = answer.ResponseStatus.ToString()}
             If answer.ResponseStatus = DocumentResponseStatus.Accepted Then s.Status = InvoiceStatus.Approved
             If answer.ResponseStatus = DocumentResponseStatus.Declined Then s.Status = InvoiceStatus.Declined
             If answer.ResponseStatus = DocumentResponseStatus.Taken Then s.Taken = True
