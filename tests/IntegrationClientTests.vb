@@ -40,14 +40,14 @@ Public Class IntegrationClientTests
     End Function
 
     <Fact>
-    Public Sub J1_ConnectsThroughAConfiguredEndpointAtAnotherAddress()
+    Public Sub ConnectsThroughAConfiguredEndpointAtAnotherAddress()
         Using configured As New IntegrationClient("Integration", address)
             Assert.True(configured.IsEInvoiceUser("1234567890", Nothing).IsSucceded)
         End Using
     End Sub
 
     <Fact>
-    Public Sub J2_ChecksTaxIdsWithAndWithoutAlias()
+    Public Sub ChecksTaxIdsWithAndWithoutAlias()
         Assert.True(client.IsEInvoiceUser("1234567890", Nothing).Value)
         Assert.True(client.IsEInvoiceUser("1234567890", "urn:mail:sales@example.com").Value)
         Assert.False(client.IsEInvoiceUser("1234567890", "urn:mail:other@example.com").Value)
@@ -55,7 +55,7 @@ Public Class IntegrationClientTests
     End Sub
 
     <Fact>
-    Public Sub J3_ListsUsersPageByPage()
+    Public Sub ListsUsersPageByPage()
         Dim page = client.GetEInvoiceUsers(New PagedQueryContext With {.PageIndex = 1, .PageSize = 3}).Value
         Assert.Equal(4, page.TotalCount)
         Assert.Equal(2, page.TotalPages)
@@ -63,7 +63,7 @@ Public Class IntegrationClientTests
     End Sub
 
     <Fact>
-    Public Sub J4_ValidatesAnInvoice()
+    Public Sub ValidatesAnInvoice()
         Dim reply = client.ValidateInvoice(Invoice("ABC2026000000001", Guid.NewGuid().ToString()).Invoice)
         Assert.True(reply.IsSucceded AndAlso reply.Value)
         reply = client.ValidateInvoice(Invoice("abc2026000000001").Invoice)
@@ -73,7 +73,7 @@ Public Class IntegrationClientTests
     End Sub
 
     <Fact>
-    Public Sub J5_SendsInvoices()
+    Public Sub SendsInvoices()
         Dim uuid = Guid.NewGuid().ToString()
         Dim reply = client.SendInvoice({Invoice("ABC2026000000001", uuid), Invoice("ABC2026000000002")})
         Assert.True(reply.IsSucceded)
@@ -84,7 +84,7 @@ Public Class IntegrationClientTests
     End Sub
 
     <Fact>
-    Public Sub J6_KeepsDraftsThenSendsOrCancelsThem()
+    Public Sub KeepsDraftsThenSendsOrCancelsThem()
         Dim ids = client.SaveAsDraft({Invoice("ABC2026000000001"), Invoice("ABC2026000000002")}).Value.Select(Function(i) i.Id).ToArray()
         Assert.Equal(InvoiceStatus.Draft, Status(ids(0)))
         Assert.Empty(If(Newest(), {}))
@@ -96,7 +96,7 @@ Public Class IntegrationClientTests
     End Sub
 
     <Fact>
-    Public Sub J7_FollowsSentInvoices()
+    Public Sub FollowsSentInvoices()
         Dim ids = Send("ABC2026000000001", "ABC2026000000002", "ABC2026000000003")
         Dim page = client.GetOutboxInvoices(New InvoiceQueryModel With {.InvoiceIds = {ids(0), ids(2)}, .PageSize = 1, .PageIndex = 1,
             .ExecutionStartDate = Date.Now.AddMinutes(-1), .ExecutionEndDate = Date.Now.AddMinutes(1)}).Value
@@ -112,7 +112,7 @@ Public Class IntegrationClientTests
     End Sub
 
     <Fact>
-    Public Sub J8_ReadsReceivedInvoices()
+    Public Sub ReadsReceivedInvoices()
         Dim id = Send("ABC2026000000001").Single()
         Assert.Equal(id, Newest(setTaken:=True).Single().Invoice.UUID)
         Assert.Null(Newest())
@@ -122,14 +122,14 @@ Public Class IntegrationClientTests
     End Sub
 
     <Fact>
-    Public Sub J9_MarksReceivedInvoicesTaken()
+    Public Sub MarksReceivedInvoicesTaken()
         Dim ids = Send("ABC2026000000001", "ABC2026000000002")
         Assert.True(client.SetInvoicesTaken({ids(0)}).Value)
         Assert.Equal(ids(1), Newest().Single().Invoice.UUID)
     End Sub
 
     <Fact>
-    Public Sub J10_AnswersReceivedInvoicesAndFollowsTheAnswers()
+    Public Sub AnswersReceivedInvoicesAndFollowsTheAnswers()
         Dim ids = Send("ABC2026000000001", "ABC2026000000002", "ABC2026000000003", "ABC2026000000004")
         Dim reply = client.SendDocumentResponse({
             New DocumentResponseInfo With {.InvoiceId = ids(0), .ResponseStatus = DocumentResponseStatus.Accepted},
@@ -145,7 +145,7 @@ Public Class IntegrationClientTests
     End Sub
 
     <Fact>
-    Public Sub J11_ShowsInvoicesAndAnswersAsHtml()
+    Public Sub ShowsInvoicesAndAnswersAsHtml()
         Dim id = Send("ABC2026000000001").Single()
         client.SendDocumentResponse({New DocumentResponseInfo With {.InvoiceId = id, .ResponseStatus = DocumentResponseStatus.Declined, .Reason = "Late"}})
         For Each view In {client.GetInboxInvoiceView(id), client.GetOutboxInvoiceView(id)}
@@ -156,7 +156,7 @@ Public Class IntegrationClientTests
     End Sub
 
     <Fact>
-    Public Sub J12_RendersViewsWithAnUploadedXslt()
+    Public Sub RendersViewsWithAnUploadedXslt()
         Dim id = Send("ABC2026000000001").Single()
         Assert.True(client.SetXsltView(XsltViewType.Invoice, "<xsl:stylesheet version='1.0' xmlns:xsl='http://www.w3.org/1999/XSL/Transform' " &
             "xmlns:cbc='urn:oasis:names:specification:ubl:schema:xsd:CommonBasicComponents-2'><xsl:output method='text'/>" &
