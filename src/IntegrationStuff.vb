@@ -38,9 +38,9 @@ End Class
 <DebuggerStepThrough()>
 <GeneratedCodeAttribute("System.Xml", "4.0.30319.18060")>
 <DesignerCategory("code")>
-<[XmlType](Namespace:="http://tempuri.org/")>
+<XmlType(Namespace:="http://tempuri.org/")>
 <XmlInclude(GetType(FlagResponse))>
-<[XmlInclude](GetType(InvoicesResponse))>
+<XmlInclude(GetType(InvoicesResponse))>
 <XmlInclude(GetType(InvoiceIdentitiesResponse))>
 <XmlInclude(GetType(InvoiceViewResponse))>
 <XmlInclude(GetType(InvoiceStatusWithLogResponse))>
@@ -108,7 +108,7 @@ End Class
 <DebuggerStepThrough()>
 <GeneratedCodeAttribute("System.Xml", "4.0.30319.18060")>
 <DesignerCategory("code")>
-<[XmlType](Namespace:="http://tempuri.org/")>
+<XmlType(Namespace:="http://tempuri.org/")>
 Public Class LineResponseInfo
     Implements System.ComponentModel.INotifyPropertyChanged
 
@@ -162,7 +162,7 @@ End Class
 <DebuggerStepThrough()>
 <GeneratedCodeAttribute("System.Xml", "4.0.30319.18060")>
 <DesignerCategory("code")>
-<[XmlType](Namespace:="http://tempuri.org/")>
+<XmlType(Namespace:="http://tempuri.org/")>
 Public Class DocumentResponseInfo
     Implements System.ComponentModel.INotifyPropertyChanged
 
@@ -240,7 +240,7 @@ End Class
 <DebuggerStepThrough()>
 <GeneratedCodeAttribute("System.Xml", "4.0.30319.18060")>
 <DesignerCategory("code")>
-<[XmlType](Namespace:="http://tempuri.org/")>
+<XmlType(Namespace:="http://tempuri.org/")>
 <XmlInclude(GetType(InvoiceQueryModel))>
 <XmlInclude(GetType(InboxInvoiceQueryModel))>
 Public Class PagedQueryContext
@@ -287,7 +287,7 @@ End Class
 ''' <summary>
 ''' The invoice list query model that can be used with any queries that uses standard query parameters.
 ''' </summary>
-<[XmlType](Namespace:="http://tempuri.org/")>
+<XmlType(Namespace:="http://tempuri.org/")>
 <Serializable()>
 <DebuggerStepThrough()>
 <GeneratedCodeAttribute("System.Xml", "4.0.30319.18060")>
@@ -351,7 +351,7 @@ End Class
 <DebuggerStepThrough()>
 <GeneratedCodeAttribute("System.Xml", "4.0.30319.18060")>
 <DesignerCategory("code")>
-<[XmlType](Namespace:="http://tempuri.org/")>
+<XmlType(Namespace:="http://tempuri.org/")>
 Public Class InboxInvoiceQueryModel
     Inherits ModGartevia.Gartevia.InvoiceQueryModel
 
@@ -393,7 +393,7 @@ End Class
 <DebuggerStepThrough()>
 <GeneratedCodeAttribute("System.Xml", "4.0.30319.18060")>
 <DesignerCategory("code")>
-<[XmlType](Namespace:="http://tempuri.org/")>
+<XmlType(Namespace:="http://tempuri.org/")>
 Public Class InvoiceLogItem
     Implements System.ComponentModel.INotifyPropertyChanged
 
@@ -510,7 +510,7 @@ End Class
 <DebuggerStepThrough()>
 <GeneratedCodeAttribute("System.Xml", "4.0.30319.18060")>
 <DesignerCategory("code")>
-<[XmlType](Namespace:="http://tempuri.org/")>
+<XmlType(Namespace:="http://tempuri.org/")>
 Public Class InvoiceStatusWithLogInfo
     Implements System.ComponentModel.INotifyPropertyChanged
 
@@ -625,7 +625,7 @@ End Class
 <DebuggerStepThrough()>
 <GeneratedCodeAttribute("System.Xml", "4.0.30319.18060")>
 <DesignerCategory("code")>
-<[XmlType](Namespace:="http://tempuri.org/")>
+<XmlType(Namespace:="http://tempuri.org/")>
 Public Class VerificationResult
     Implements System.ComponentModel.INotifyPropertyChanged
 
@@ -682,7 +682,7 @@ End Class
 <DebuggerStepThrough()>
 <GeneratedCodeAttribute("System.Xml", "4.0.30319.18060")>
 <DesignerCategory("code")>
-<[XmlType](Namespace:="http://tempuri.org/")>
+<XmlType(Namespace:="http://tempuri.org/")>
 Public Class ViewResult
     Implements System.ComponentModel.INotifyPropertyChanged
 
@@ -743,7 +743,7 @@ End Class
 <DebuggerStepThrough()>
 <GeneratedCodeAttribute("System.Xml", "4.0.30319.18060")>
 <DesignerCategory("code")>
-<[XmlType](Namespace:="http://tempuri.org/")>
+<XmlType(Namespace:="http://tempuri.org/")>
 Public Class InvoiceIdentity
     Implements System.ComponentModel.INotifyPropertyChanged
 
@@ -787,7 +787,7 @@ End Class
 <DebuggerStepThrough()>
 <GeneratedCodeAttribute("System.Xml", "4.0.30319.18060")>
 <DesignerCategory("code")>
-<[XmlType](Namespace:="http://tempuri.org/")>
+<XmlType(Namespace:="http://tempuri.org/")>
 Public Class DocumentResponseStatusInfo
     Implements System.ComponentModel.INotifyPropertyChanged
 
@@ -859,7 +859,7 @@ End Class
 ''' </summary>
 <Serializable()>
 <GeneratedCodeAttribute("System.Xml", "4.0.30319.18060")>
-<[XmlType](Namespace:="http://tempuri.org/")>
+<XmlType(Namespace:="http://tempuri.org/")>
 Public Enum InvoiceStatus
     Draft
     Canceled
@@ -873,7 +873,7 @@ End Enum
 ''' </summary>
 <Serializable()>
 <GeneratedCodeAttribute("System.Xml", "4.0.30319.18060")>
-<[XmlType](Namespace:="http://tempuri.org/")>
+<XmlType(Namespace:="http://tempuri.org/")>
 Public Enum DocumentResponseStatus
     Accepted
     Declined
@@ -885,7 +885,7 @@ End Enum
 ''' </summary>
 <Serializable()>
 <GeneratedCodeAttribute("System.Xml", "4.0.30319.18060")>
-<[XmlType](Namespace:="http://tempuri.org/")>
+<XmlType(Namespace:="http://tempuri.org/")>
 Public Enum DocumentResponseEntityStatus
     None
     Succeeded
@@ -897,7 +897,7 @@ End Enum
 ''' </summary>
 <Serializable()>
 <GeneratedCodeAttribute("System.Xml", "4.0.30319.18060")>
-<[XmlType](Namespace:="http://tempuri.org/")>
+<XmlType(Namespace:="http://tempuri.org/")>
 Public Enum XsltViewType
     Invoice
     DocumentResponse
@@ -910,7 +910,7 @@ End Enum
 <DebuggerStepThrough()>
 <GeneratedCodeAttribute("System.Xml", "4.0.30319.18060")>
 <DesignerCategory("code")>
-<[XmlType](Namespace:="urn:oasis:names:specification:ubl:schema:xsd:Invoice-2")>
+<XmlType(Namespace:="urn:oasis:names:specification:ubl:schema:xsd:Invoice-2")>
 Public Class InvoiceType
     Implements System.ComponentModel.INotifyPropertyChanged
 
@@ -967,7 +967,7 @@ End Class
 <DebuggerStepThrough()>
 <GeneratedCodeAttribute("System.Xml", "4.0.30319.18060")>
 <DesignerCategory("code")>
-<[XmlType](Namespace:="http://tempuri.org/")>
+<XmlType(Namespace:="http://tempuri.org/")>
 Public Class InvoiceInfo
     Implements System.ComponentModel.INotifyPropertyChanged
 
@@ -1011,7 +1011,7 @@ End Class
 <DebuggerStepThrough()>
 <GeneratedCodeAttribute("System.Xml", "4.0.30319.18060")>
 <DesignerCategory("code")>
-<[XmlType](Namespace:="http://tempuri.org/")>
+<XmlType(Namespace:="http://tempuri.org/")>
 Public Class InvoiceStatusInfo
     Implements System.ComponentModel.INotifyPropertyChanged
 
@@ -1107,7 +1107,7 @@ End Class
 <DebuggerStepThrough()>
 <GeneratedCodeAttribute("System.Xml", "4.0.30319.18060")>
 <DesignerCategory("code")>
-<[XmlType](Namespace:="http://tempuri.org/")>
+<XmlType(Namespace:="http://tempuri.org/")>
 Public Class SystemUser
     Implements System.ComponentModel.INotifyPropertyChanged
 
@@ -1151,7 +1151,7 @@ End Class
 <DebuggerStepThrough()>
 <GeneratedCodeAttribute("System.Xml", "4.0.30319.18060")>
 <DesignerCategory("code")>
-<[XmlType](Namespace:="http://tempuri.org/")>
+<XmlType(Namespace:="http://tempuri.org/")>
 Public Class PagedResponseOfInvoiceInfo
     Implements System.ComponentModel.INotifyPropertyChanged
 
@@ -1221,7 +1221,7 @@ End Class
 <DebuggerStepThrough()>
 <GeneratedCodeAttribute("System.Xml", "4.0.30319.18060")>
 <DesignerCategory("code")>
-<[XmlType](Namespace:="http://tempuri.org/")>
+<XmlType(Namespace:="http://tempuri.org/")>
 Public Class PagedResponseOfSystemUser
     Implements System.ComponentModel.INotifyPropertyChanged
 
